@@ -389,7 +389,7 @@ Public Class Form1
         savini()
     End Sub
 
-    Private Sub delong_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub delong_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delong.CheckedChanged
         savini()
     End Sub
 
@@ -714,6 +714,7 @@ Public Class Form1
         If (result = DialogResult.OK) Then
             tboldarh.Text = [of].SelectedPath
         End If
+        savini()
     End Sub
 
     Private Sub Button34_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button34.Click
