@@ -44,6 +44,7 @@ Public Class Server
         accepting.Start()
     End Sub
 
+    ' Answers one request and closes the connection, which ends the answer
     Private Sub Serve(client As TcpClient)
         Using client
             Dim stream As NetworkStream = client.GetStream()
@@ -57,7 +58,7 @@ Public Class Server
             Dim length As Integer = 0
             For Each line As String In lines
                 If line.StartsWith("Content-Length:", StringComparison.OrdinalIgnoreCase) Then length = CInt(line.Substring(15))
-                If line.StartsWith("Expect: 100-continue", StringComparison.OrdinalIgnoreCase) Then Send(stream, "100 Continue", Nothing)
+                If line.StartsWith("Expect: 100-continue", StringComparison.OrdinalIgnoreCase) Then Send(stream, "HTTP/1.1 100 Continue" & vbCrLf & vbCrLf)
             Next
             Dim body(length - 1) As Byte
             Dim got As Integer = 0
@@ -72,16 +73,14 @@ Public Class Server
             Catch ex As Exception
                 Console.Error.WriteLine(ex)
             End Try
-            If answer Is Nothing Then Send(stream, "404 Not Found", New Byte() {}) Else Send(stream, "200 OK", answer)
+            Send(stream, "HTTP/1.1 " & If(answer Is Nothing, "404 Not Found", "200 OK") & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+            If answer IsNot Nothing Then stream.Write(answer, 0, answer.Length)
         End Using
     End Sub
 
-    Private Shared Sub Send(stream As Stream, status As String, body As Byte())
-        Dim head As String = "HTTP/1.1 " & status & vbCrLf
-        If body IsNot Nothing Then head &= "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf
-        Dim bytes As Byte() = Encoding.ASCII.GetBytes(head & vbCrLf)
+    Private Shared Sub Send(stream As Stream, head As String)
+        Dim bytes As Byte() = Encoding.ASCII.GetBytes(head)
         stream.Write(bytes, 0, bytes.Length)
-        If body IsNot Nothing Then stream.Write(body, 0, body.Length)
     End Sub
 
     Private Function Route(url As Uri, body As String) As Byte()
