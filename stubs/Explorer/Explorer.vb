@@ -7,9 +7,11 @@ Module Explorer
     Sub Main(args As String())
         Dim folder As String = String.Join(" ", args)
         Dim list As New ListBox With {.Dock = DockStyle.Fill}
-        For Each entry As String In Directory.GetFileSystemEntries(folder)
-            list.Items.Add(Path.GetFileName(entry))
-        Next
+        If Directory.Exists(folder) Then
+            For Each entry As String In Directory.GetFileSystemEntries(folder)
+                list.Items.Add(Path.GetFileName(entry))
+            Next
+        End If
         Dim window As New Form With {.Text = folder}
         window.Controls.Add(list)
         Application.Run(window)
