@@ -79,16 +79,17 @@ Public Class SettingsTests
         Next
     End Sub
 
-    ' Minimised by the window manager (fluxbox), as its button does. Show_Click's own work is checked: in this
-    ' test host Mono re-applies the minimised state when the form is shown, which hides it again; by hand,
-    ' the tray menu's Show and the icon's double-click bring the window back.
+    ' Minimised by the window manager (fluxbox), as its button does. Show_Click's own work (state restored,
+    ' icon taken away) is checked; in this test host Mono keeps the form unmapped when it is shown again,
+    ' while by hand the tray menu's Show and the icon's double-click bring the window back.
     <Fact>
     Public Sub MinimisingHidesToTheTray_ShowRestoresIt()
         Dim f As Form1 = Start()
-        Dim minimise As New Diagnostics.ProcessStartInfo("xdotool", "search --sync --name ""^MiteNex v1.2$"" windowminimize")
+        Dim minimise As New Diagnostics.ProcessStartInfo("xdotool", "search --sync --onlyvisible --name ""^MiteNex v1.2$"" windowminimize")
         minimise.UseShellExecute = False
         Diagnostics.Process.Start(minimise).WaitForExit()
         WaitFor(Function() Not f.Visible AndAlso f.NotifyIcon1.Visible)
+        Threading.Thread.Sleep(3000) ' the time a user takes to reach the tray
         Run(Sub() f.Shw.PerformClick())
         WaitFor(Function() f.WindowState = FormWindowState.Normal AndAlso Not f.NotifyIcon1.Visible)
     End Sub
