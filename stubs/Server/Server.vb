@@ -122,6 +122,7 @@ Public Class Server
         Dim folders As String() = Directory.GetDirectories(Path.Combine(data, "archives"))
         If folders.Length = 0 Then Return "empty"
         Array.Sort(folders)
+        Dim keys As String() = {"id", "game_id", "room_id", "limit_id", "tables", "name", "filesize", "hands_num", "hands_day", "url", "downloads"}
         Dim fields As New List(Of String)
         For i As Integer = 0 To folders.Length - 1
             Dim name As String = Path.GetFileName(folders(i))
@@ -131,7 +132,6 @@ Public Class Server
                 (Zip(folders(i)).Length / 1048576.0).ToString("0.00", CultureInfo.InvariantCulture), Hands(folders(i)).ToString,
                 CLng((day - New DateTime(1970, 1, 1)).TotalSeconds).ToString,
                 "http://downloads.example/dl.php?f=" & name & ".zip&id=" & email, Count(email, name & ".zip").ToString}
-            Dim keys As String() = {"id", "game_id", "room_id", "limit_id", "tables", "name", "filesize", "hands_num", "hands_day", "url", "downloads"}
             For k As Integer = 0 To keys.Length - 1
                 fields.Add("files%5B" & i & "%5D%5B" & keys(k) & "%5D=" & Uri.EscapeDataString(values(k)))
             Next
