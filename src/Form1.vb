@@ -277,6 +277,7 @@ Public Class Form1
 
         Dim prms As String = "email=" & TextBox1.Text.Replace(" ", "").Replace("@", "%40") & "&password=" & pas
         Dim gitms As String = ""
+        DGV.CurrentCell = Nothing
         For i As Integer = DGV.Rows.Count - 1 To 0 Step -1
             DGV.Rows.Remove(DGV.Rows(i))
         Next

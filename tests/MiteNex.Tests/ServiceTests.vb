@@ -69,6 +69,21 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
+    Public Sub DownloadAfterABoxWasClickedListsWhatWasLeftOut()
+        Dim f As Form1 = SignedIn()
+        Run(Sub()
+                f.Button6.PerformClick()
+                f.DGV.CurrentCell = f.DGV.Rows(1).Cells("cdwn")
+                f.DGV.Rows(1).Cells("cdwn").Value = False
+                f.Button7.PerformClick()
+            End Sub)
+        WaitFor(Function() Not f.tmdown.Enabled AndAlso f.tblog.Text.EndsWith("New hands available." & vbCrLf))
+        Assert.Equal({"PokerStars+"}, Rooms(f))
+        Assert.True(File.Exists(Hh("888", "Gamma.txt")))
+        Assert.True(File.Exists(Hh("PTY", "Delta.txt")))
+    End Sub
+
+    <Fact>
     Public Sub DownloadWithDeleteAndFolderPerArchive()
         Dim f As Form1 = SignedIn()
         Run(Sub()
