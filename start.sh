@@ -9,9 +9,9 @@ for project in src/MiteNex.vbproj stubs/Server/Server.vbproj stubs/Explorer/Expl
 done
 mono "$root/stubs/Server/bin/Debug/net48/Server.exe" "$port" &
 server=$!
+trap 'kill $server' EXIT
 sleep 1
 export http_proxy="http://127.0.0.1:$port" MONO_IOMAP=all PATH="$root/stubs:$PATH"
 mono "$root/src/bin/Debug/net48/MiteNex.exe"
 # Update Loader starts the new program and ends the old one: keep the stand-in while one runs
 while pgrep -f "$root/src/bin/Debug/net48/MiteNex.exe" > /dev/null; do sleep 1; done
-kill $server

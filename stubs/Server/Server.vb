@@ -89,7 +89,7 @@ Public Class Server
             Case "downloads.example/client/v"
                 Return Text(File.ReadAllText(Path.Combine(data, "version.txt")).Trim())
             Case "downloads.example/client/upd.zip"
-                Return Zip(updateFolder)
+                Return Zip(updateFolder, "-upd\.zip$;-MiteNex\.old$")
             Case "downloads.example/api/downloader/"
                 Dim form = HttpUtility.ParseQueryString(body)
                 Return Text(Archives(form("email"), form("password")))
@@ -178,9 +178,10 @@ Public Class Server
         Return sb.ToString
     End Function
 
-    Private Shared Function Zip(folder As String) As Byte()
+    ' upd.zip holds the program's files, not what the client itself writes in that folder
+    Private Shared Function Zip(folder As String, Optional leaveOut As String = Nothing) As Byte()
         Dim memory As New MemoryStream, all As String = Nothing
-        Call New FastZip().CreateZip(memory, folder, True, all, all)
+        Call New FastZip().CreateZip(memory, folder, True, leaveOut, all)
         Return memory.ToArray()
     End Function
 
