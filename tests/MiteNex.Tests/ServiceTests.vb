@@ -28,9 +28,10 @@ Public Class ServiceTests
         Return Path.Combine({Folder, "Handhistories"}.Concat(parts).ToArray())
     End Function
 
-    Private Sub Download(f As Form1)
+    ' Download selected, up to the re-check that ends it
+    Private Sub Download(f As Form1, Optional recheck As String = "No new hands yet.")
         Run(Sub() f.Button7.PerformClick())
-        WaitFor(Function() Not f.tmdown.Enabled AndAlso f.tblog.Text.EndsWith("No new hands yet." & vbCrLf))
+        WaitFor(Function() Not f.tmdown.Enabled AndAlso f.tblog.Text.EndsWith(recheck & vbCrLf))
     End Sub
 
     <Fact>
@@ -75,9 +76,8 @@ Public Class ServiceTests
                 f.Button6.PerformClick()
                 f.DGV.CurrentCell = f.DGV.Rows(1).Cells("cdwn")
                 f.DGV.Rows(1).Cells("cdwn").Value = False
-                f.Button7.PerformClick()
             End Sub)
-        WaitFor(Function() Not f.tmdown.Enabled AndAlso f.tblog.Text.EndsWith("New hands available." & vbCrLf))
+        Download(f, "New hands available.")
         Assert.Equal({"PokerStars+"}, Rooms(f))
         Assert.True(File.Exists(Hh("888", "Gamma.txt")))
         Assert.True(File.Exists(Hh("PTY", "Delta.txt")))
