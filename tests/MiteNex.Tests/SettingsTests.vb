@@ -79,18 +79,36 @@ Public Class SettingsTests
         Next
     End Sub
 
-    ' Minimised by the window manager (fluxbox), as its button does. Show_Click's own work (state restored,
-    ' icon taken away) is checked; in this test host Mono keeps the form unmapped when it is shown again,
-    ' while by hand the tray menu's Show and the icon's double-click bring the window back.
+    ' What xdotool prints
+    Private Shared Function Xdotool(arguments As String) As String
+        Dim start As New Diagnostics.ProcessStartInfo("xdotool", arguments)
+        start.UseShellExecute = False
+        start.RedirectStandardOutput = True
+        Using run As Diagnostics.Process = Diagnostics.Process.Start(start)
+            Dim printed As String = run.StandardOutput.ReadToEnd()
+            run.WaitForExit()
+            Return printed.Trim()
+        End Using
+    End Function
+
+    ' The program itself, minimised by the window manager (fluxbox) as its button does, then brought back by a
+    ' double-click on its icon in fluxbox's tray, the bottom right corner. The tray menu's Show runs the same lines.
     <Fact>
-    Public Sub MinimisingHidesToTheTray_ShowRestoresIt()
-        Dim f As Form1 = Start()
-        Dim minimise As New Diagnostics.ProcessStartInfo("xdotool", "search --sync --onlyvisible --name ""^MiteNex v1.2$"" windowminimize")
-        minimise.UseShellExecute = False
-        Diagnostics.Process.Start(minimise).WaitForExit()
-        WaitFor(Function() Not f.Visible AndAlso f.NotifyIcon1.Visible)
-        Threading.Thread.Sleep(3000) ' the time a user takes to reach the tray
-        Run(Sub() f.Shw.PerformClick())
-        WaitFor(Function() f.WindowState = FormWindowState.Normal AndAlso Not f.NotifyIcon1.Visible)
+    Public Sub MinimisingHidesToTheTray_DoubleClickRestoresIt()
+        Dim start As New Diagnostics.ProcessStartInfo("mono", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MiteNex.exe"))
+        start.UseShellExecute = False
+        start.WorkingDirectory = Folder
+        Dim program As Diagnostics.Process = Diagnostics.Process.Start(start)
+        Try
+            Dim window As String = "search --onlyvisible --name ""^MiteNex v1.2$"""
+            Xdotool("search --sync --onlyvisible --name ""^MiteNex v1.2$"" windowminimize")
+            WaitFor(Function() Xdotool(window) = "" AndAlso File.Exists(Path.Combine(Folder, "loader.ini")))
+            Threading.Thread.Sleep(3000) ' the time a user takes to reach the tray
+            Dim screen As String() = Xdotool("getdisplaygeometry").Split(" "c)
+            Xdotool("mousemove " & (CInt(screen(0)) - 10) & " " & (CInt(screen(1)) - 10) & " click --repeat 2 --delay 80 1")
+            WaitFor(Function() Xdotool(window) <> "")
+        Finally
+            program.Kill()
+        End Try
     End Sub
 End Class
