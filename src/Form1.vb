@@ -242,7 +242,7 @@ Public Class Form1
                 If itm(i + 1) = "32768" Then currw.Cells("Room").Value = "PSZ" : currw.Cells("drom").Value = "PSZ"
                 If itm(i + 1) = "262144" Then currw.Cells("Room").Value = "MCG" : currw.Cells("drom").Value = "MCG"
                 If itm(i + 1) = "32" Then currw.Cells("Room").Value = "ONG" : currw.Cells("drom").Value = "ONG"
-                currw.Cells("FullRoom").Value = rfn(Array.IndexOf(rsn, currw.Cells("Room").Value))
+                If Array.IndexOf(rsn, currw.Cells("Room").Value) >= 0 Then currw.Cells("FullRoom").Value = rfn(Array.IndexOf(rsn, currw.Cells("Room").Value))
                 currw.Cells("stak").Value = itms(itm(i))
                 currw.Cells("dte").Value = CDate(itm(i + 5)).ToShortDateString
                 currw.Cells("amh").Value = "n/a"
@@ -257,6 +257,7 @@ Public Class Form1
     End Sub
 
     Private Sub chknwhnds()
+        If wc.IsBusy Then Return 'the running download ends with a check
         Dim pas As String = TextBox2.Text
         Dim md5Hasher As MD5 = MD5.Create()
         Dim byd() As Byte = md5Hasher.ComputeHash(Encoding.Default.GetBytes(pas))
@@ -347,7 +348,7 @@ Public Class Form1
                         currw.Cells("Room").Value = itm(i + 2).Split("=")(1)
                         'room description
                         currw.Cells("drom").Value = itm(i + 2).Split("=")(1)
-                        currw.Cells("FullRoom").Value = rfn(Array.IndexOf(rsn, currw.Cells("Room").Value))
+                        If Array.IndexOf(rsn, currw.Cells("Room").Value) >= 0 Then currw.Cells("FullRoom").Value = rfn(Array.IndexOf(rsn, currw.Cells("Room").Value))
                     End If
                     If itm(i + 1).Contains("game_id =") Then
                         currw.Cells("game").Value = itm(i + 1).Split("=")(1)
@@ -613,14 +614,14 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        For Each currw In DGV.Rows
-            If currw.Visible = True And currw.ReadOnly = False Then currw.Cells("cdwn").Value = True
+        For Each rw As DataGridViewRow In DGV.Rows
+            If rw.Visible = True And rw.ReadOnly = False Then rw.Cells("cdwn").Value = True
         Next
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        For Each currw In DGV.Rows
-            If currw.Visible = True Then currw.Cells("cdwn").Value = False
+        For Each rw As DataGridViewRow In DGV.Rows
+            If rw.Visible = True Then rw.Cells("cdwn").Value = False
         Next
     End Sub
 
@@ -669,7 +670,9 @@ Public Class Form1
         'Download abort
         tmdown.Enabled = False
         wc.CancelAsync()
-        tblog.Text = tblog.Text + DateTime.Now + vbTab + currw.Cells("dldfle").Value.ToString + " - Download abort by user" + vbCrLf
+        If currw.DataGridView Is DGV AndAlso currw.Cells("dldfle").Value IsNot Nothing Then
+            tblog.Text = tblog.Text + DateTime.Now + vbTab + currw.Cells("dldfle").Value.ToString + " - Download abort by user" + vbCrLf
+        End If
     End Sub
 
     Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize

@@ -2,6 +2,7 @@ Imports System.Drawing
 Imports System.IO
 Imports System.Linq
 Imports System.Net
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -98,10 +99,44 @@ Public Class ServiceTests
         Assert.False(Directory.Exists(Path.Combine(Folder, "Old_archives")))
     End Sub
 
+    ' Check all and Check new hands pressed while the first archive is on its way leave the row it ends on
+    <Fact>
+    Public Sub CheckingWhileDownloadingKeepsTheDownloadedRow()
+        Dim f As Form1 = SignedIn()
+        Run(Sub()
+                f.Button6.PerformClick()
+                GetType(Timer).GetMethod("OnTick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.tmdown, {EventArgs.Empty})
+                f.Button3.PerformClick()
+                f.chcknewh.PerformClick()
+            End Sub)
+        Download(f)
+        Assert.True(File.Exists(Hh("888", "Gamma.txt")))
+        Assert.DoesNotContain("failed", Run(Function() f.tblog.Text))
+    End Sub
+
+    ' A feed record of a room the program has no folder for is listed, not a crash of the check
+    <Fact>
+    Public Sub FeedRoomWithNoFolderIsListed()
+        Dim data As String = Directory.CreateDirectory(Path.Combine(Folder, "data", "archives")).Parent.FullName
+        For Each name As String In {"users.txt", "version.txt"}
+            File.Copy(Path.Combine(Root, "stubs", "Server", "data", name), Path.Combine(data, name))
+        Next
+        File.WriteAllText(Path.Combine(data, "partner.txt"), "10;16;1;2;ONS_THNL_SH_1-2_20261212.zip;2026-12-12")
+        Dim feed As New Stubs.Server(0, data, Root)
+        feed.Start()
+        WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", feed.Port)
+        Dim f As Form1 = SignedIn()
+        Run(Sub() f.Button6.PerformClick())
+        Assert.Equal({"+"}, Rooms(f))
+        Assert.Equal("1/2", Run(Function() f.DGV.Rows(0).Cells("stak").Value))
+    End Sub
+
     <Fact>
     Public Sub StopAbortsTheDownloads()
         Dim f As Form1 = SignedIn()
+        Run(Sub() f.Button5.PerformClick()) ' nothing to stop yet: before a check, then before a download
         Run(Sub() f.Button6.PerformClick())
+        Run(Sub() f.Button5.PerformClick())
         Run(Sub() f.Button7.PerformClick())
         WaitFor(Function() CStr(f.DGV.Rows(0).Cells("status").Value) <> "")
         Run(Sub() f.Button5.PerformClick())
