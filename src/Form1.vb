@@ -161,6 +161,9 @@ Public Class Form1
             fz.ExtractZip(pth & "\" & "upd.zip", pth, Nothing)
             File.Delete(pth & "\" & "upd.zip")
         Catch ex As Exception
+            tblog.Text = tblog.Text + DateTime.Now + vbTab + ex.Message + vbCrLf
+            File.Copy(pth & "\" & flnm & ".old", flpath, True)
+            Exit Sub
         End Try
         Dim pth3 As String = Application.ExecutablePath
         System.Diagnostics.Process.Start(pth3)
@@ -459,6 +462,7 @@ Public Class Form1
                     Continue For
                 End If
                 Dim zFileNm As String = zipEntry.Name
+                If Path.IsPathRooted(zFileNm) OrElse Array.IndexOf(zFileNm.Split("/"c, "\"c), "..") >= 0 Then Continue For
 
                 Dim buffer As Byte() = New Byte(4096 - 1) {}
                 ' 4K is optimum
