@@ -199,7 +199,7 @@ Public Class Form1
         game(3) = "PL"
         Dim gitms As String = ""
         Try
-            Dim wr As HttpWebRequest = CType(WebRequest.Create(urd & "?id=" & TextBox1.Text), HttpWebRequest)
+            Dim wr As HttpWebRequest = CType(WebRequest.Create(urd & "?id=" & System.Web.HttpUtility.UrlEncode(TextBox1.Text)), HttpWebRequest)
             wr.Method = "GET"
             wr.Timeout = 15000
             wr.UserAgent = "Mozilla/4.0 (compatible; MSIE 8.0; Windows NT 5.1; Trident/4.0; MRSPUTNIK 2, 3, 0, 305; .NET CLR 2.0.50727; .NET CLR 3.0.4506.2152; .NET CLR 3.5.30729; AskTbFXTV5/5.9.1.14019)"
@@ -211,6 +211,7 @@ Public Class Form1
             Dim read As New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
             read = New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
             gitms = read.ReadToEnd
+            rs.Close()
         Catch ex As Exception
             tblog.Text = tblog.Text + DateTime.Now + vbTab + ex.Message + vbCrLf
         End Try
@@ -225,7 +226,7 @@ Public Class Form1
             For i As Integer = 0 To itm.Length - 2 Step 5
                 DGV.Rows.Add()
                 currw = DGV.Rows(DGV.Rows.Count - 1)
-                currw.Cells("link").Value = "http://downloads.example/dl.php?f=" & itm(i + 4) & "&id=" & TextBox1.Text
+                currw.Cells("link").Value = "http://downloads.example/dl.php?f=" & itm(i + 4) & "&id=" & System.Web.HttpUtility.UrlEncode(TextBox1.Text)
                 currw.Cells("downcnt").Value = 0
                 tm = "New hands available."
                 currw.Cells("cdwn").Value = True
@@ -279,7 +280,7 @@ Public Class Form1
         Next
         pas = sb2.ToString
 
-        Dim prms As String = "email=" & TextBox1.Text.Replace(" ", "").Replace("@", "%40") & "&password=" & pas
+        Dim prms As String = "email=" & System.Web.HttpUtility.UrlEncode(TextBox1.Text.Replace(" ", "")) & "&password=" & pas
         Dim gitms As String = ""
         DGV.CurrentCell = Nothing
         For i As Integer = DGV.Rows.Count - 1 To 0 Step -1
@@ -297,11 +298,14 @@ Public Class Form1
             wr.KeepAlive = True
             Dim byte1251() As Byte = System.Text.Encoding.GetEncoding(1251).GetBytes(prms)
             wr.ContentLength = byte1251.Length
-            wr.GetRequestStream().Write(byte1251, 0, byte1251.Length)
+            Using rqs As Stream = wr.GetRequestStream()
+                rqs.Write(byte1251, 0, byte1251.Length)
+            End Using
             Dim rs As HttpWebResponse = CType(wr.GetResponse(), HttpWebResponse)
             Dim read As New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
             read = New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
             gitms = read.ReadToEnd
+            rs.Close()
         Catch ex As Exception
             tblog.Text = tblog.Text + DateTime.Now + vbTab + ex.Message + vbCrLf
         End Try
@@ -325,7 +329,7 @@ Public Class Form1
             Lver.BackColor = ColorTranslator.FromHtml("Silver")
             Lver.Text = ""
             tbmsg.Text = ""
-            For i As Integer = 0 To itm.Length - 1 Step 11
+            For i As Integer = 0 To itm.Length - 11 Step 11
                 Dim itm2 As String() = itm(i + 10).Split("=")
                 If Val(itm2(1)) > 3 Then 'solve bug error @
                 Else
