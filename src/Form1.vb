@@ -549,16 +549,14 @@ Public Class Form1
 
     Private Sub wc_DownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs) Handles wc.DownloadProgressChanged
         'Progress start
-        Dim bytesIn As Double = 0.0
-        Dim kbs As Double = 0.0
-        Dim totalBytes As Double = e.BytesReceived
+        Dim percent As Double = 0.0
+        Dim fileBytes As Double = 0.0
         If currw.Cells("flsze").Value = "n/a" = False Then
-            kbs = Val(currw.Cells("flsze").Value) * 1024 * 1024
-            bytesIn = totalBytes * 100 / kbs
+            fileBytes = Val(currw.Cells("flsze").Value) * 1024 * 1024
+            percent = e.BytesReceived * 100 / fileBytes
         End If
-        If bytesIn <= 100 Then ProgressBar1.Value = bytesIn
-        Label1.Text = e.BytesReceived
-        Label1.Text = "Download " + currw.Cells("dldfle").Value.ToString.Replace(currw.Cells("dldir").Value, "") + "        " + Format(e.BytesReceived / 1024, "### ###.0") + " of " + Format(kbs / 1024, "### ###.0") + " kb"
+        If percent <= 100 Then ProgressBar1.Value = percent
+        Label1.Text = "Download " + currw.Cells("dldfle").Value.ToString.Replace(currw.Cells("dldir").Value, "") + "        " + Format(e.BytesReceived / 1024, "### ###.0") + " of " + Format(fileBytes / 1024, "### ###.0") + " kb"
     End Sub
 
     Private Sub tmdown_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmdown.Tick
