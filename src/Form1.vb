@@ -87,14 +87,14 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim nmro As System.Drawing.Color = Drawing.Color.Silver
+        Dim rowColor As System.Drawing.Color = Drawing.Color.Silver
         ptch = Directory.GetCurrentDirectory
         Dim j As Short
         For j = 0 To rfn.Length - 1
-            If nmro = Color.Gainsboro Then nmro = Color.Silver Else nmro = Color.Gainsboro
+            If rowColor = Color.Gainsboro Then rowColor = Color.Silver Else rowColor = Color.Gainsboro
             DGO.Rows.Add()
             currw = DGO.Rows(DGO.Rows.Count - 1)
-            currw.DefaultCellStyle.BackColor = nmro
+            currw.DefaultCellStyle.BackColor = rowColor
             currw.Cells("tbname").Value = rfn(j)
             currw.Cells("tbpath").Value = ptch & Path.DirectorySeparatorChar & "Handhistories" & Path.DirectorySeparatorChar & rsn(j)
             currw.Cells("btchange").Value = "Change"
@@ -366,8 +366,8 @@ Public Class Form1
                     If itm(i + 3).Contains("limit_id =") Then
                         currw.Cells("stak").Value = itm(i + 3).Split("=")(1).Replace("%2B", "+")
                     End If
-                    Dim zeroData As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)
-                    Dim hd As DateTime = zeroData.AddSeconds(Val(itm(i + 8).Split("=")(1)))
+                    Dim unixEpoch As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)
+                    Dim hd As DateTime = unixEpoch.AddSeconds(Val(itm(i + 8).Split("=")(1)))
                     If itm(i + 8).Contains("hands_day =") Then
                         currw.Cells("dte").Value = hd.ToShortDateString
                     End If
@@ -387,9 +387,9 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim [of] As FolderBrowserDialog = New FolderBrowserDialog
-        [of].Description = "Select the Folder for Ongame hands"
-        Dim result As DialogResult = [of].ShowDialog()
+        Dim dialog As FolderBrowserDialog = New FolderBrowserDialog
+        dialog.Description = "Select the Folder for Ongame hands"
+        Dim result As DialogResult = dialog.ShowDialog()
         If (result = DialogResult.OK) Then
         End If
     End Sub
@@ -583,9 +583,9 @@ Public Class Form1
                         currw.Cells("dldfle").Value = currw.Cells("dldir").Value + tmp
                     End If
 
-                    Dim lpt As String = Path.GetDirectoryName(currw.Cells("dldfle").Value)
+                    Dim folder As String = Path.GetDirectoryName(currw.Cells("dldfle").Value)
                     currw.Cells("status").Value = "D"
-                    If Not Directory.Exists(lpt) Then Directory.CreateDirectory(lpt)
+                    If Not Directory.Exists(folder) Then Directory.CreateDirectory(folder)
                     Try
                         bus = 0
                         wc.DownloadFileAsync(New Uri(currw.Cells("link").Value), currw.Cells("dldfle").Value)
@@ -717,12 +717,12 @@ Public Class Form1
     End Sub
 
     Private Sub Button35_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button35.Click
-        Dim [of] As FolderBrowserDialog = New FolderBrowserDialog
-        [of].Description = "Select the folder for old archives"
-        [of].SelectedPath = tboldarh.Text
-        Dim result As DialogResult = [of].ShowDialog()
+        Dim dialog As FolderBrowserDialog = New FolderBrowserDialog
+        dialog.Description = "Select the folder for old archives"
+        dialog.SelectedPath = tboldarh.Text
+        Dim result As DialogResult = dialog.ShowDialog()
         If (result = DialogResult.OK) Then
-            tboldarh.Text = [of].SelectedPath
+            tboldarh.Text = dialog.SelectedPath
         End If
         savini()
     End Sub
@@ -734,12 +734,12 @@ Public Class Form1
     Private Sub DGO_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGO.CellClick
         If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
         If DGO.Columns(e.ColumnIndex).Name = "btchange" Then
-            Dim [of] As FolderBrowserDialog = New FolderBrowserDialog
-            [of].Description = "Select the folder for " & DGO.Rows(e.RowIndex).Cells("tbname").Value & " unzipped handhistories"
-            [of].SelectedPath = DGO.Rows(e.RowIndex).Cells("tbpath").Value
-            Dim result As DialogResult = [of].ShowDialog()
+            Dim dialog As FolderBrowserDialog = New FolderBrowserDialog
+            dialog.Description = "Select the folder for " & DGO.Rows(e.RowIndex).Cells("tbname").Value & " unzipped handhistories"
+            dialog.SelectedPath = DGO.Rows(e.RowIndex).Cells("tbpath").Value
+            Dim result As DialogResult = dialog.ShowDialog()
             If (result = DialogResult.OK) Then
-                DGO.Rows(e.RowIndex).Cells("tbpath").Value = [of].SelectedPath
+                DGO.Rows(e.RowIndex).Cells("tbpath").Value = dialog.SelectedPath
             End If
             savini()
         End If
