@@ -13,19 +13,19 @@ Imports System.ComponentModel
 Public Class Form1
     Dim ur As String
     Dim urd As String
-    Dim bus As Integer
+    Dim ready As Integer
     Dim tmr As Integer
     Dim ptch As String
     Dim usreml As String
     Dim ver As String
-    Dim tm As String
+    Dim checkResult As String
     Private rfn As String() = "PartyPoker|Ipoker|888|PokerStars|PS ZOOM|Ongame|Ong. Strobe|FullTilt|MicroGaming|PokerStars.fr|PokerStars.es|PokerStars.it".Split("|")
     Private rsn As String() = "PTY|IPN|888|PS|PSZ|ONG|ONS|FTP|MCG|PSF|PSE|PSI".Split("|")
     Dim currw As System.Windows.Forms.DataGridViewRow
     Private WithEvents wc As New System.Net.WebClient
 
     Private Sub savini()
-        If bus = 0 Then Return 'not save ini when load
+        If ready = 0 Then Return 'not save ini when load
         Dim s As String = TextBox1.Text & vbCrLf
         s &= TextBox2.Text & vbCrLf
         For i = 0 To DGO.Rows.Count - 1
@@ -119,11 +119,11 @@ Public Class Form1
             Catch ex As Exception
 
             End Try
-            bus = 1
+            ready = 1
             savini()
         End If
         If TextBox2.Text.Length = 0 Then TabControl1.SelectedTab = Options Else TabControl1.SelectedTab = Main
-        bus = 1
+        ready = 1
         chkupd() 'check new version
         Dim flpth As String = Path.GetDirectoryName(Application.ExecutablePath) & "\MiteNex.old"
         If File.Exists(flpth) Then
@@ -215,20 +215,20 @@ Public Class Form1
         Catch ex As Exception
             tblog.Text = tblog.Text + DateTime.Now + vbTab + ex.Message + vbCrLf
         End Try
-        tm = "No new hands yet."
+        checkResult = "No new hands yet."
         Dim itm As String() = gitms.Split(";")
         If itm.Length > 4 Then
             If Labwarn.Text.Contains("Error: ") Then
                 Labwarn.BackColor = ColorTranslator.FromHtml("Silver")
                 Labwarn.Text = ""
             End If
-            tm = "New hands available."
+            checkResult = "New hands available."
             For i As Integer = 0 To itm.Length - 2 Step 5
                 DGV.Rows.Add()
                 currw = DGV.Rows(DGV.Rows.Count - 1)
                 currw.Cells("link").Value = "http://downloads.example/dl.php?f=" & itm(i + 4) & "&id=" & System.Web.HttpUtility.UrlEncode(TextBox1.Text)
                 currw.Cells("downcnt").Value = 0
-                tm = "New hands available."
+                checkResult = "New hands available."
                 currw.Cells("cdwn").Value = True
                 DGV.FirstDisplayedScrollingRowIndex = DGV.RowCount - 1
                 currw.Cells("tsze").Value = size(itm(i + 2))
@@ -255,7 +255,7 @@ Public Class Form1
                 currw.Cells("dlte").Value = delong.Checked.ToString
                 i += 1
             Next
-            tblog.Text = tblog.Text + DateTime.Now + vbTab + tm + vbCrLf
+            tblog.Text = tblog.Text + DateTime.Now + vbTab + checkResult + vbCrLf
             DGV.FirstDisplayedScrollingRowIndex = DGV.RowCount - 1
         End If
     End Sub
@@ -324,7 +324,7 @@ Public Class Form1
         End If
         gitms = gitms.Replace("%5B", " ").Replace("%5D", " ").Replace("%2F", "/")
         Dim itm As String() = gitms.Split("&")
-        tm = "No new hands yet."
+        checkResult = "No new hands yet."
         If itm.Length >= 9 Then
             Lver.BackColor = ColorTranslator.FromHtml("Silver")
             Lver.Text = ""
@@ -340,7 +340,7 @@ Public Class Form1
                     If Val(itm2(1)) > 0 Then
                         currw.Visible = False
                     Else
-                        tm = "New hands available."
+                        checkResult = "New hands available."
                         currw.Cells("cdwn").Value = True
                         DGV.FirstDisplayedScrollingRowIndex = DGV.RowCount - 1
                     End If
@@ -381,7 +381,7 @@ Public Class Form1
                     currw.Cells("dlte").Value = delong.Checked.ToString
                 End If
             Next
-            tblog.Text = tblog.Text + DateTime.Now + vbTab + tm + vbCrLf
+            tblog.Text = tblog.Text + DateTime.Now + vbTab + checkResult + vbCrLf
         End If
         dealerchknwhnds()
     End Sub
@@ -513,7 +513,7 @@ Public Class Form1
         If e.Error IsNot Nothing AndAlso e.Error.Message <> Nothing Then
             tblog.Text = tblog.Text + DateTime.Now + vbTab + e.Error.Message + vbCrLf
             currw.Cells("status").Value = "Down F"
-            bus = 1
+            ready = 1
             Return
         End If
         Label1.Text = "Done"
@@ -544,7 +544,7 @@ Public Class Form1
                 End Try
             End If
         End If
-        bus = 1
+        ready = 1
     End Sub
 
     Private Sub wc_DownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs) Handles wc.DownloadProgressChanged
@@ -561,7 +561,7 @@ Public Class Form1
 
     Private Sub tmdown_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmdown.Tick
         ' Look for DGV.rows were CDLD = truw
-        If bus = 1 Then
+        If ready = 1 Then
             For Each currw In DGV.Rows
                 currw.Cells("status").Value = ""
                 If currw.Cells("cdwn").Value = True Then
@@ -587,12 +587,12 @@ Public Class Form1
                     currw.Cells("status").Value = "D"
                     If Not Directory.Exists(folder) Then Directory.CreateDirectory(folder)
                     Try
-                        bus = 0
+                        ready = 0
                         wc.DownloadFileAsync(New Uri(currw.Cells("link").Value), currw.Cells("dldfle").Value)
                     Catch ex As Exception
                         tblog.Text = tblog.Text + DateTime.Now + vbTab + ex.Message + vbCrLf
                         currw.Cells("status").Value = "Down F"
-                        bus = 1
+                        ready = 1
                     End Try
                     'download end
                     currw.Cells("cdwn").Value = False
