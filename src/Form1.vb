@@ -104,7 +104,6 @@ Public Class Form1
         ver = "1.2"
         urd = "http://www.partner.example/today2.php"
         If File.Exists(ptch & "\loader.ini") Then
-            Dim line As String() = File.ReadAllLines(ptch & "\loader.ini")
             Dim nr As String() = File.ReadAllLines(ptch & "\loader.ini")
             If nr.Length < 17 Then File.Delete(ptch & "\loader.ini") 'bug fix error10
         End If
@@ -165,14 +164,12 @@ Public Class Form1
             File.Copy(pth & "\" & flnm & ".old", flpath, True)
             Exit Sub
         End Try
-        Dim pth3 As String = Application.ExecutablePath
-        System.Diagnostics.Process.Start(pth3)
+        System.Diagnostics.Process.Start(flpath)
         Application.Exit()
     End Sub
 
     Private Sub dealerchknwhnds()
-        Dim itms As String() = New String(0) {}
-        ReDim itms(26)
+        Dim itms(26) As String
         itms(4) = "0.05/0.10"
         itms(5) = "0.10/0.15"
         itms(6) = "0.10/0.20"
@@ -187,13 +184,11 @@ Public Class Form1
         itms(16) = "25/50"
         itms(18) = "50/100"
         itms(15) = "All above 15/30"
-        Dim size As String() = New String(0) {}
-        ReDim size(4)
+        Dim size(4) As String
         size(0) = "HU"
         size(1) = "SH"
         size(2) = "FR"
-        Dim game As String() = New String(0) {}
-        ReDim game(4)
+        Dim game(4) As String
         game(1) = "FL"
         game(2) = "NL"
         game(3) = "PL"
@@ -209,7 +204,6 @@ Public Class Form1
             wr.KeepAlive = True
             Dim rs As HttpWebResponse = CType(wr.GetResponse(), HttpWebResponse)
             Dim read As New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
-            read = New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
             gitms = read.ReadToEnd
             rs.Close()
         Catch ex As Exception
@@ -303,7 +297,6 @@ Public Class Form1
             End Using
             Dim rs As HttpWebResponse = CType(wr.GetResponse(), HttpWebResponse)
             Dim read As New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
-            read = New System.IO.StreamReader(rs.GetResponseStream, System.Text.Encoding.GetEncoding(1251))
             gitms = read.ReadToEnd
             rs.Close()
         Catch ex As Exception
