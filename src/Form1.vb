@@ -105,7 +105,7 @@ Public Class Form1
         urd = "http://www.partner.example/today2.php"
         If File.Exists(ptch & "\loader.ini") Then
             Dim nr As String() = File.ReadAllLines(ptch & "\loader.ini")
-            If nr.Length < 17 Then File.Delete(ptch & "\loader.ini") 'bug fix error10
+            If nr.Length < 17 Then File.Delete(ptch & "\loader.ini")
         End If
         If File.Exists(ptch & "\loader.ini") Then
             ldini()
@@ -132,7 +132,7 @@ Public Class Form1
     End Sub
 
     Private Sub chkupd()
-        Lver.BackColor = ColorTranslator.FromHtml("Silver")
+        Lver.BackColor = Color.Silver
         Lver.Text = ""
         Try
             Dim vr As String = wc.DownloadString("http://downloads.example/client/v")
@@ -141,7 +141,7 @@ Public Class Form1
                 Lver.BackColor = Color.MistyRose
                 Lver.Text = "New version of MiteNex availible! For update push button 'Update' on options tab."
             End If
-        Catch ex As Exception 'bug fix error7
+        Catch ex As Exception
         End Try
     End Sub
 
@@ -213,7 +213,7 @@ Public Class Form1
         Dim itm As String() = gitms.Split(";")
         If itm.Length > 4 Then
             If Labwarn.Text.Contains("Error: ") Then
-                Labwarn.BackColor = ColorTranslator.FromHtml("Silver")
+                Labwarn.BackColor = Color.Silver
                 Labwarn.Text = ""
             End If
             checkResult = "New hands available."
@@ -305,26 +305,26 @@ Public Class Form1
         If gitms.Contains("empty") Then
 
         End If
-        Labwarn.BackColor = ColorTranslator.FromHtml("Silver")
+        Labwarn.BackColor = Color.Silver
         Labwarn.Text = ""
         If gitms.Contains("Error: Password incorrect") Then
-            Labwarn.BackColor = ColorTranslator.FromHtml("LightSalmon")
+            Labwarn.BackColor = Color.LightSalmon
             Labwarn.Text = "Password incorrect!   Enter correct password"
         End If
         If gitms.Contains("Error: User not found") Then
-            Labwarn.BackColor = ColorTranslator.FromHtml("LightSalmon")
+            Labwarn.BackColor = Color.LightSalmon
             Labwarn.Text = "User not found!   Enter correct your registration email (not email for hands)"
         End If
         gitms = gitms.Replace("%5B", " ").Replace("%5D", " ").Replace("%2F", "/")
         Dim itm As String() = gitms.Split("&")
         checkResult = "No new hands yet."
         If itm.Length >= 9 Then
-            Lver.BackColor = ColorTranslator.FromHtml("Silver")
+            Lver.BackColor = Color.Silver
             Lver.Text = ""
             tbmsg.Text = ""
             For i As Integer = 0 To itm.Length - 11 Step 11
                 Dim itm2 As String() = itm(i + 10).Split("=")
-                If Val(itm2(1)) > 3 Then 'solve bug error @
+                If Val(itm2(1)) > 3 Then
                 Else
                     DGV.Rows.Add()
                     currw = DGV.Rows(DGV.Rows.Count - 1)
@@ -533,7 +533,7 @@ Public Class Form1
                         File.Move(currw.Cells("dldfle").Value, tboldarh.Text & "\" & nm)
                     End If
                     tblog.Text = tblog.Text + DateTime.Now + vbTab + currw.Cells("dldfle").Value + "  moved" + vbCrLf
-                Catch ex As Exception  'bug fix error55
+                Catch ex As Exception
                 End Try
             End If
         End If
