@@ -553,7 +553,7 @@ Public Class Form1
     End Sub
 
     Private Sub tmdown_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmdown.Tick
-        ' Look for DGV.rows were CDLD = truw
+        ' Look for DGV.rows where cdwn = True
         If ready = 1 Then
             For Each currw In DGV.Rows
                 currw.Cells("status").Value = ""
